@@ -8,19 +8,23 @@ Module MRScore
     Public Scores As New List(Of Integer)
 
     ''' <summary>
-    ''' Reads the Score file beside the executable, one score a line. No file gives an empty list.
+    ''' The Score file beside the executable, built the way MRLicense builds its License path.
+    ''' </summary>
+    Private Function ScorePath() As String
+        Return Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location) & "\Score"
+    End Function
+
+    ''' <summary>
+    ''' Reads the Score file, one score a line. No file gives an empty list.
     ''' </summary>
     Public Sub Get_Score()
-        Dim scorePath As String
         Dim astreamReader As StreamReader
-        scorePath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
-        scorePath = scorePath & "\Score"
 
         Scores.Clear()
-        If Not File.Exists(scorePath) Then
+        If Not File.Exists(ScorePath()) Then
             Exit Sub
         End If
-        astreamReader = New StreamReader(scorePath)
+        astreamReader = New StreamReader(ScorePath())
         Do While astreamReader.EndOfStream = False
             Scores.Add(CInt(astreamReader.ReadLine))
         Loop
@@ -45,12 +49,9 @@ Module MRScore
     ''' Replaces the Score file with the list, one score a line.
     ''' </summary>
     Public Sub Save_Score()
-        Dim scorePath As String
         Dim astreamwrite As StreamWriter
-        scorePath = Path.GetDirectoryName(Assembly.GetExecutingAssembly().Location)
-        scorePath = scorePath & "\Score"
 
-        astreamwrite = New StreamWriter(scorePath)
+        astreamwrite = New StreamWriter(ScorePath())
         For Each score1 As Integer In Scores
             astreamwrite.WriteLine(score1)
         Next

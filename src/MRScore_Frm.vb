@@ -1,7 +1,6 @@
 Public Class MRScore_Frm
 
     Private Sub MRScore_Frm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        lstScores.Items.Clear()
         For Each score1 As Integer In Scores
             lstScores.Items.Add(score1)
         Next
