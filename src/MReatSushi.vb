@@ -267,7 +267,7 @@ Public Class MReatSushi
                     For cx = 0 To 6
                         ' Edges count as inside, so a click on a shared border takes the first
                         ' cell scanned. The loops stop at the first change of status.
-                        If CheckRectangle(cx * 32, cy * 32, 32, 32, x, y) Then
+                        If CheckRectangle(5 + cx * 32, 5 + cy * 32, 32, 32, x, y) Then
                             If status = 1 Then
                                 If Grid(cx, cy) >= 0 And Grid(cx, cy) < 12 Then
                                     selx1 = cx

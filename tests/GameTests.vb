@@ -24,11 +24,12 @@ Public Class GameTests
     End Function
 
     ''' <summary>
-    ''' Clicks the middle of a cell of the board as a player does, scaled to the box's size.
+    ''' Clicks a tile of the board as a player does, scaled to the box's size: inTile pixels right
+    ''' of and below the tile's top left corner, its middle by default.
     ''' </summary>
-    Private Sub ClickCell(ByVal cx As Integer, ByVal cy As Integer)
+    Private Sub ClickCell(ByVal cx As Integer, ByVal cy As Integer, Optional ByVal inTile As Integer = 16)
         Dim vv As Double = frm.P_Game.Image.Width / frm.P_Game.Width
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, CInt((cx * 32 + 21) / vv), CInt((cy * 32 + 21) / vv), 0)
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, CInt((5 + cx * 32 + inTile) / vv), CInt((5 + cy * 32 + inTile) / vv), 0)
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.P_Game, {args})
     End Sub
 
@@ -91,6 +92,14 @@ Public Class GameTests
             Application.DoEvents()
         Loop
         Assert.Equal({-1, -1, -1, 3}, {Grid()(0, 0), Grid()(1, 0), Grid()(2, 0), Grid()(3, 0)})
+    End Sub
+
+    <Fact>
+    Public Sub ClicksNearTheRightAndBottomEdgeOfTiles_SwapThoseTiles()
+        DealRowOfThreeAfterSwap()
+        ClickCell(2, 0, 29)
+        ClickCell(4, 4, 29)
+        Assert.Equal("Score:8", frm.lScore.Text)
     End Sub
 
     <Fact>
