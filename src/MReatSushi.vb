@@ -410,15 +410,15 @@ Public Class MReatSushi
     End Sub
 
     ''' <summary>
-    ''' Keeps P_Game a centred square whose side is the smaller of the form's width and height.
+    ''' Keeps P_Game a centred square whose side is the smaller of the client area's width and height.
     ''' </summary>
     Private Sub MReatSushi_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
         Dim xx As Integer
-        xx = Me.Width
-        If xx > Me.Height Then xx = Me.Height
-        P_Game.Left = (Me.Width - xx) / 2
+        xx = Me.ClientSize.Width
+        If xx > Me.ClientSize.Height Then xx = Me.ClientSize.Height
+        P_Game.Left = (Me.ClientSize.Width - xx) / 2
         P_Game.Width = xx
-        P_Game.Top = (Me.Height - xx) / 2
+        P_Game.Top = (Me.ClientSize.Height - xx) / 2
         P_Game.Height = xx
 
     End Sub

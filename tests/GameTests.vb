@@ -129,7 +129,8 @@ Public Class GameTests
     Public Sub Resize_KeepsTheBoardSquare()
         frm.Size = New Size(400, 300)
         Assert.Equal(frm.P_Game.Width, frm.P_Game.Height)
-        Assert.Equal(Math.Min(frm.Width, frm.Height), frm.P_Game.Width)
+        Assert.Equal(frm.ClientSize.Height, frm.P_Game.Height)
+        Assert.Equal(0, frm.P_Game.Top)
     End Sub
 
     <Fact>
