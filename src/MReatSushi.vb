@@ -151,7 +151,7 @@ Public Class MReatSushi
         Dim h As Integer = P_Game.Height
         g.Clear(Color.Red)
 
-        g.FillRectangle(New SolidBrush(Color.White), 5, 5, w - 10, h - 10)
+        g.FillRectangle(Brushes.White, 5, 5, w - 10, h - 10)
 
 
         Dim x As Integer
@@ -167,11 +167,12 @@ Public Class MReatSushi
             Next x
         Next y
         If status = 2 Or status = 3 Then
-            g.DrawRectangle(New Pen(Color.Black), selx1 * 32 + 2, sely1 * 32 + 2, 28, 28)
-            If status = 3 Then g.DrawRectangle(New Pen(Color.Black), selx2 * 32 + 2, sely2 * 32 + 2, 28, 28)
+            g.DrawRectangle(Pens.Black, selx1 * 32 + 2, sely1 * 32 + 2, 28, 28)
+            If status = 3 Then g.DrawRectangle(Pens.Black, selx2 * 32 + 2, sely2 * 32 + 2, 28, 28)
         End If
 
 
+        g.Dispose()
         P_Game.Invalidate()
         Paint_Rectangle()
     End Sub
@@ -185,13 +186,14 @@ Public Class MReatSushi
             For x = 0 To 6
                 xx = x * 32 + 6
                 yy = y * 32 + 6
-                g.DrawRectangle(New Pen(Color.White), xx, yy, 30, 30)
+                g.DrawRectangle(Pens.White, xx, yy, 30, 30)
             Next x
         Next y
         If status = 2 Or status = 3 Then
-            g.DrawRectangle(New Pen(Color.Black), selx1 * 32 + 6, sely1 * 32 + 6, 30, 30)
-            If status = 3 Then g.DrawRectangle(New Pen(Color.Black), selx2 * 32 + 6, sely2 * 32 + 6, 30, 30)
+            g.DrawRectangle(Pens.Black, selx1 * 32 + 6, sely1 * 32 + 6, 30, 30)
+            If status = 3 Then g.DrawRectangle(Pens.Black, selx2 * 32 + 6, sely2 * 32 + 6, 30, 30)
         End If
+        g.Dispose()
         P_Game.Invalidate()
         Exchange()
 
@@ -211,6 +213,7 @@ Public Class MReatSushi
             g = Graphics.FromImage(P_Game.Image)
             g.DrawImage(My.Resources.TilesSushi, 5 + selx1 * 32, 5 + sely1 * 32, SpriteRect(Grid(selx1, sely1)), GraphicsUnit.Pixel)
             g.DrawImage(My.Resources.TilesSushi, 5 + selx2 * 32, 5 + sely2 * 32, SpriteRect(Grid(selx2, sely2)), GraphicsUnit.Pixel)
+            g.Dispose()
             status = 1
             Check_Destroy()
         End If
@@ -401,11 +404,12 @@ Public Class MReatSushi
         For x = 0 To 6
             For y = 0 To 6
                 If Grid(x, y) = -1 Then
-                    g.FillRectangle(New SolidBrush(Color.White), 5 + x * 32, 5 + y * 32, 32, 32)
+                    g.FillRectangle(Brushes.White, 5 + x * 32, 5 + y * 32, 32, 32)
 
                 End If
             Next y
         Next x
+        g.Dispose()
         P_Game.Invalidate()
     End Sub
 
@@ -440,7 +444,7 @@ Public Class MReatSushi
                     tmp = tmp + 1
                     xi = Grid(x, y) - 50 + 12
                     If Grid(x, y) > 58 Then
-                        g.FillRectangle(New SolidBrush(Color.White), 5 + x * 32, 5 + y * 32, 32, 32)
+                        g.FillRectangle(Brushes.White, 5 + x * 32, 5 + y * 32, 32, 32)
                     Else
                         g.DrawImage(My.Resources.TilesSushi, 5 + x * 32, 5 + y * 32, SpriteRect(xi), GraphicsUnit.Pixel)
 
@@ -452,6 +456,7 @@ Public Class MReatSushi
 
             Next y
         Next x
+        g.Dispose()
         If tmp = 0 Then
             Timer1.Enabled = False
         Else
@@ -503,6 +508,7 @@ Public Class MReatSushi
             End If
             MsgBox("Game Finished")
         End If
+        g.Dispose()
         P_Game.Invalidate()
 
     End Sub
