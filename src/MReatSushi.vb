@@ -205,11 +205,10 @@ Public Class MReatSushi
     Public Sub Exchange()
         If status = 3 Then
             Dim g As Graphics
-            Dim conta As Integer
-            ' This local conta hides the field that Check_Destroy counts with.
-            conta = Grid(selx1, sely1)
+            Dim swap As Integer
+            swap = Grid(selx1, sely1)
             Grid(selx1, sely1) = Grid(selx2, sely2)
-            Grid(selx2, sely2) = conta
+            Grid(selx2, sely2) = swap
             g = Graphics.FromImage(P_Game.Image)
             g.DrawImage(My.Resources.TilesSushi, 5 + selx1 * 32, 5 + sely1 * 32, SpriteRect(Grid(selx1, sely1)), GraphicsUnit.Pixel)
             g.DrawImage(My.Resources.TilesSushi, 5 + selx2 * 32, 5 + sely2 * 32, SpriteRect(Grid(selx2, sely2)), GraphicsUnit.Pixel)
@@ -483,7 +482,7 @@ Public Class MReatSushi
         Dim vt(12) As Integer
         Dim g As Graphics = Graphics.FromImage(P_Game.Image)
         P_Game.Invalidate()
-        Dim Not_end As Boolean
+        Dim Game_Over As Boolean
         For x = 0 To 12
             vt(x) = 0
         Next x
@@ -494,11 +493,11 @@ Public Class MReatSushi
                 End If
             Next y
         Next x
-        Not_end = True
+        Game_Over = True
         For x = 0 To 12
-            If vt(x) > 2 Then Not_end = False
+            If vt(x) > 2 Then Game_Over = False
         Next x
-        If Not_end Then
+        If Game_Over Then
             ' The score is stored once per game, but the message shows on every check that finds
             ' the end.
             If Game_Finished = False Then
