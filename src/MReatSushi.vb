@@ -248,10 +248,10 @@ Public Class MReatSushi
                 ' The image is stretched to fit the box, so the click is scaled to image pixels.
                 ' Only the width ratio is used, which holds because the resize handler keeps the
                 ' box square.
-                Dim vv As Double = P_Game.Image.Width / P_Game.Width
+                Dim ratio As Double = P_Game.Image.Width / P_Game.Width
                 Dim st As Integer
-                x = x * vv
-                y = y * vv
+                x = x * ratio
+                y = y * ratio
                 st = status
                 If status = 1 Then
                     selx1 = -1
@@ -435,12 +435,12 @@ Public Class MReatSushi
         Dim x As Integer
         Dim y As Integer
         Dim g As Graphics = Graphics.FromImage(P_Game.Image)
-        Dim tmp As Integer = 0
+        Dim fading As Integer = 0
         For x = 0 To 6
             For y = 0 To 6
                 If Grid(x, y) >= 50 Then
                     Dim xi As Integer
-                    tmp = tmp + 1
+                    fading = fading + 1
                     xi = Grid(x, y) - 50 + 12
                     If Grid(x, y) > 58 Then
                         g.FillRectangle(Brushes.White, 5 + x * 32, 5 + y * 32, 32, 32)
@@ -456,7 +456,7 @@ Public Class MReatSushi
             Next y
         Next x
         g.Dispose()
-        If tmp = 0 Then
+        If fading = 0 Then
             Timer1.Enabled = False
         Else
             P_Game.Invalidate()
