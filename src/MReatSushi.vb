@@ -222,15 +222,11 @@ Public Class MReatSushi
     ''' which is Rectangle(64, 32, 32, 32).
     ''' </summary>
     Public Function SpriteRect(ByVal n1 As Integer) As Rectangle
-        Dim r As Rectangle
-        Dim c As Integer
         Dim xx As Integer
         Dim yy As Integer
-        c = Int(n1 / 5)
-        yy = c
+        yy = Int(n1 / 5)
         xx = n1 Mod 5
-        r = New Rectangle(xx * 32, yy * 32, 32, 32)
-        Return r
+        Return New Rectangle(xx * 32, yy * 32, 32, 32)
     End Function
 
     ''' <summary>
@@ -465,10 +461,7 @@ Public Class MReatSushi
     End Sub
 
     Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
-        Dim vv As String = ""
-
-        vv = "Developer by John Sample 2007" & Chr(13) & "http://www.sample-dev.example"
-        MessageBox.Show(vv, "MReatSushi", MessageBoxButtons.OK, MessageBoxIcon.Information, _
+        MessageBox.Show("Developer by John Sample 2007" & vbCr & "http://www.sample-dev.example", "MReatSushi", MessageBoxButtons.OK, MessageBoxIcon.Information, _
             MessageBoxDefaultButton.Button1)
     End Sub
 
@@ -480,7 +473,6 @@ Public Class MReatSushi
         Dim x As Integer
         Dim y As Integer
         Dim vt(12) As Integer
-        Dim g As Graphics = Graphics.FromImage(P_Game.Image)
         P_Game.Invalidate()
         Dim Game_Over As Boolean
         For x = 0 To 12
@@ -507,7 +499,6 @@ Public Class MReatSushi
             End If
             MsgBox("Game Finished")
         End If
-        g.Dispose()
         P_Game.Invalidate()
 
     End Sub
