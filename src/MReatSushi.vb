@@ -374,7 +374,7 @@ Public Class MReatSushi
             elabora(x, y + 1, v1)
         End If
     End Sub
-    Public Sub elimina(ByVal x As Integer, ByVal y As Integer, ByVal v1 As Integer, ByVal val2 As String)
+    Public Sub elimina(ByVal x As Integer, ByVal y As Integer, ByVal v1 As Integer, ByVal val2 As Integer)
         If x < 0 Then Exit Sub
         If y < 0 Then Exit Sub
         If x > 6 Then Exit Sub
