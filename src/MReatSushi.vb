@@ -412,13 +412,13 @@ Public Class MReatSushi
     ''' Keeps P_Game a centred square whose side is the smaller of the client area's width and height.
     ''' </summary>
     Private Sub MReatSushi_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
-        Dim xx As Integer
-        xx = Me.ClientSize.Width
-        If xx > Me.ClientSize.Height Then xx = Me.ClientSize.Height
-        P_Game.Left = (Me.ClientSize.Width - xx) / 2
-        P_Game.Width = xx
-        P_Game.Top = (Me.ClientSize.Height - xx) / 2
-        P_Game.Height = xx
+        Dim side As Integer
+        side = Me.ClientSize.Width
+        If side > Me.ClientSize.Height Then side = Me.ClientSize.Height
+        P_Game.Left = (Me.ClientSize.Width - side) / 2
+        P_Game.Width = side
+        P_Game.Top = (Me.ClientSize.Height - side) / 2
+        P_Game.Height = side
 
     End Sub
 
@@ -435,13 +435,13 @@ Public Class MReatSushi
         For x = 0 To 6
             For y = 0 To 6
                 If Grid(x, y) >= 50 Then
-                    Dim xi As Integer
+                    Dim sprite As Integer
                     fading = fading + 1
-                    xi = Grid(x, y) - 50 + 12
+                    sprite = Grid(x, y) - 50 + 12
                     If Grid(x, y) > 58 Then
                         g.FillRectangle(Brushes.White, 5 + x * 32, 5 + y * 32, 32, 32)
                     Else
-                        g.DrawImage(My.Resources.TilesSushi, 5 + x * 32, 5 + y * 32, SpriteRect(xi), GraphicsUnit.Pixel)
+                        g.DrawImage(My.Resources.TilesSushi, 5 + x * 32, 5 + y * 32, SpriteRect(sprite), GraphicsUnit.Pixel)
 
                     End If
                     Grid(x, y) = Grid(x, y) + 1
