@@ -28,8 +28,8 @@ Public Class GameTests
     ''' of and below the tile's top left corner, its middle by default.
     ''' </summary>
     Private Sub ClickCell(ByVal cx As Integer, ByVal cy As Integer, Optional ByVal inTile As Integer = 16)
-        Dim vv As Double = frm.P_Game.Image.Width / frm.P_Game.Width
-        Dim args As New MouseEventArgs(MouseButtons.Left, 1, CInt((5 + cx * 32 + inTile) / vv), CInt((5 + cy * 32 + inTile) / vv), 0)
+        Dim ratio As Double = frm.P_Game.Image.Width / frm.P_Game.Width
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, CInt((5 + cx * 32 + inTile) / ratio), CInt((5 + cy * 32 + inTile) / ratio), 0)
         GetType(Control).GetMethod("OnMouseDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.P_Game, {args})
     End Sub
 
